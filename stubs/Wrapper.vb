@@ -106,14 +106,16 @@ Public Class Wrapper
     End Sub
 
     ' Raises StartedSpeaking and returns; a background thread raises Progress for each word and
-    ' Phoneme for each of its phonemes, writes the sound and raises FinishedSpeaking.
+    ' Phoneme for each of its phonemes, writes the sound and raises FinishedSpeaking. The thread
+    ' raises each event through Send, which keeps them in order, on the context the Wrapper was made on.
     Public Sub Speak(text As String)
-        Dim voiceFile As String = CurrentChannel.VoiceFile
-        Dim wordsPerMinute As Integer = NormalWordsPerMinute * (10 + CurrentChannel.Tempo) \ 10
-        Dim volume As Integer = CurrentChannel.Volume
+        Dim channel As Channel = CurrentChannel
+        Dim voiceFile As String = channel.VoiceFile
+        Dim wordsPerMinute As Integer = NormalWordsPerMinute * (10 + channel.Tempo) \ 10
+        Dim volume As Integer = channel.Volume
         ' Balance -100 leaves the left side only and 100 the right side only; the other side stays at full.
-        Dim leftGain As Double = Math.Min(1, (100 - CurrentChannel.Balance) / 100)
-        Dim rightGain As Double = Math.Min(1, (100 + CurrentChannel.Balance) / 100)
+        Dim leftGain As Double = Math.Min(1, (100 - channel.Balance) / 100)
+        Dim rightGain As Double = Math.Min(1, (100 + channel.Balance) / 100)
 
         RaiseEvent StartedSpeaking(Me, EventArgs.Empty)
         Dim speaking As New Thread(
