@@ -13,7 +13,7 @@ Public Class Form1
             Dim userDataPath As String = .UserDataPath
             Dim defaultVoiceName As String = .PreferredVoiceName
             Dim voices As List(Of String) = New List(Of String)(CInt(.VoiceCount))
-            Dim curVoiceIndex As Integer = -1
+            Dim curVoiceIndex As Integer = 0
 
             ' Voice ids run from 1 to VoiceCount, so id 1 sits at list index 0; a VoiceCount of 0
             ' runs no pass.

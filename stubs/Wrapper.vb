@@ -63,8 +63,7 @@ Public Class Wrapper
     Public ReadOnly Property PreferredVoiceName As String
         Get
             Dim language As String = CultureInfo.CurrentUICulture.TwoLetterISOLanguageName
-            Dim preferred As Voice = If(_voices.Find(Function(v) v.Language = language), _voices.FirstOrDefault())
-            Return preferred?.Name
+            Return _voices.Find(Function(v) v.Language = language)?.Name
         End Get
     End Property
 

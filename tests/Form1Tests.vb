@@ -9,8 +9,8 @@ Public Class Form1Tests
 
     ' The wrapper's events come back through the synchronization context that is current when
     ' Form1 makes it, and Application.DoEvents delivers them, as the program's message loop does.
-    Private Function OpenForm() As Form1
-        Thread.CurrentThread.CurrentUICulture = New CultureInfo("nl-NL")
+    Private Function OpenForm(Optional culture As String = "nl-NL") As Form1
+        Thread.CurrentThread.CurrentUICulture = New CultureInfo(culture)
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
         AddHandler Application.ThreadException, Sub(sender, e) _threadExceptions.Add(e.Exception)
         Dim form As New Form1()
@@ -42,6 +42,11 @@ Public Class Form1Tests
 
         Assert.Equal(voiceNames, form.cmbInstalledVoices.Items.Cast(Of String)())
         Assert.Equal("Dutch", form.cmbInstalledVoices.SelectedItem)
+        form.Close()
+
+        ' The invariant culture's language has no voice, so the first voice is taken.
+        form = OpenForm("")
+        Assert.Equal(voiceNames.First(), form.cmbInstalledVoices.SelectedItem)
         form.Close()
     End Sub
 
